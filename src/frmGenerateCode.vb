@@ -136,7 +136,7 @@ Public Class frmGenerateCode
     Private Sub DecompileProductCode()
         If tbUser.Text.Length > 10 Then tbUser.Text = tbUser.Text.Substring(0, 10)
         HDD.CountKeys(tbUser.Text)
-        HDD.Encrypted = tbHDDCode.Text
+        HDD.Encrypted = Mid(tbHDDCode.Text, 3)
         HDD.DecryptStr()
         Call MessageBox.Show("Decompile product code:" & ControlChars.NewLine & HDD.DecryptedStr, msgboxLORVATRO.dlg.OK)
     End Sub
@@ -166,7 +166,7 @@ Public Class frmGenerateCode
         DecompileProductCode()
     End Sub
 
-    Private Sub comType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comType.SelectedIndexChanged
         buGenHDD_Click(Nothing, Nothing)
         Button1_Click(Nothing, Nothing)
     End Sub
@@ -287,7 +287,7 @@ Public Class frmGenerateCode
 
     End Function
 
-    Private Sub comModule_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comModule_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comModule.SelectedIndexChanged
         Zmena()
     End Sub
 
