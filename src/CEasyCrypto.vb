@@ -12,13 +12,8 @@ Public Class CEasyCrypto
     End Function
 
     Public Overrides Function Decrypt() As String
-        Dim mmm As Date = Date.Parse(aEncrypted)
-        aDecrypted.AddDays(-1)
-        aDecrypted.AddMonths(-1)
-        aDecrypted.AddYears(-1)
-        aDecrypted.AddMinutes(-1)
-        aDecrypted.AddSeconds(-1)
-        aDecrypted.AddHours(-1)
+        Dim mmm() As String = Split(Trim(aEncrypted))
+        aDecrypted = New Date(CInt(mmm(2)) - 1, CInt(mmm(1)) - 1, CInt(mmm(0)) - 1, CInt(mmm(3)) - 1, CInt(mmm(4)) - 1, CInt(mmm(5)) - 1)
         Return CStr(aDecrypted)
     End Function
 

@@ -40,4 +40,14 @@ Public Class CryptoTests
         Assert.Equal(17, New CGrupa(23).Inv(65))
         Assert.Equal(0, New CGrupa(36).Inv(6))
     End Sub
+
+    <Fact>
+    Public Sub EasyDecryptGivesBackTheDateThatEncryptWasGiven()
+        Dim easy As New CEasyCrypto()
+        easy.Decrypted = #3/5/2026 2:07:09 PM#
+        Dim back As New CEasyCrypto()
+        back.Encrypted = easy.Encrypt()
+        back.Decrypt()
+        Assert.Equal(#3/5/2026 2:07:09 PM#, back.Decrypted)
+    End Sub
 End Class
