@@ -25,6 +25,10 @@ Public Class GenerateCodeTests
         Return message
     End Function
 
+    Private Function LoadRegistration(ByVal f As Form) As String
+        Return LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro")))
+    End Function
+
     Private Sub Generator(ByVal act As Action(Of Form))
         ShowDialog(New frmGenerateCode("Example", "Example", 1, 0, folder), Sub(f)
                                                                                  act(f)
@@ -39,7 +43,7 @@ Public Class GenerateCodeTests
     <Fact>
     Public Sub ProductCodeIsModuleTypeAndTheSerialEncryptedByTheCodeText()
         Generator(Sub(f)
-                      LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro")))
+                      LoadRegistration(f)
                       Choose(f, "comModule", 1)
                       Choose(f, "comType", 1)
                       Assert.Equal("00:1A:2B:3", f.Controls("tbUser").Text)
@@ -53,7 +57,7 @@ Public Class GenerateCodeTests
     <Fact>
     Public Sub LicenceCodeEncryptsTheValidDateOrTheUnlimitedOne()
         Generator(Sub(f)
-                      LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro")))
+                      LoadRegistration(f)
                       Choose(f, "comModule", 1)
                       Dim unlimited As CheckBox = CType(f.Controls("chBoxUnlimeted"), CheckBox)
                       unlimited.Checked = False
@@ -70,7 +74,7 @@ Public Class GenerateCodeTests
     <Fact>
     Public Sub DecodedLicenceCodeGivesTheDateBackAndAChangedOneTheFirstOf2001()
         Generator(Sub(f)
-                      LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro")))
+                      LoadRegistration(f)
                       Click(f.Controls("Button1"))
                       Assert.Equal("Decripted licence code:" & vbCrLf & "31. 12. 2099 00:00", MessageOf(f.Controls("Button3")))
                       f.Controls("LaOutput").Text = "276LTTPKKAAAB"
@@ -81,7 +85,7 @@ Public Class GenerateCodeTests
     <Fact>
     Public Sub DecodedProductCodeGivesTheSerialBack()
         Generator(Sub(f)
-                      LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro")))
+                      LoadRegistration(f)
                       Choose(f, "comType", 2)
                       Click(f.Controls("buGenHDD"))
                       Assert.Equal("Decompile product code:" & vbCrLf & "EXAMPLE10", MessageOf(f.Controls("Button2")))
@@ -91,7 +95,7 @@ Public Class GenerateCodeTests
     <Fact>
     Public Sub LoadedRegistrationMakesTheCodesAgain()
         Generator(Sub(f)
-                      Assert.Null(LoadXml(f, WriteFile("reg.xml", Registration("Registration", "Example Pro"))))
+                      Assert.Null(LoadRegistration(f))
                       Assert.Equal("Example Pro", f.Controls("lblProductName").Text)
                       Assert.Equal("WD-WCC4N12", f.Controls("tbUser").Text)
                       Assert.Equal("276LTTPKKAAAA-0087C0FJ83M", f.Controls("txtResult").Text)
