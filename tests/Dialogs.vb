@@ -44,10 +44,15 @@ Module Dialogs
                       End Sub)
     End Function
 
+    ' How many MessageOf waits are open; a message goes to the innermost one.
+    Private depth As Integer
+
     ' Clicks the button and gives back the text of the message that it showed, which is closed, or Nothing.
     Function MessageOf(ByVal button As Control) As String
         Dim text As String = Nothing
-        Dim tm As Timer = Answer(Function(f) TypeOf f Is msgboxLORVATRO OrElse f.GetType().Name = "MessageBoxForm",
+        depth += 1
+        Dim mine As Integer = depth
+        Dim tm As Timer = Answer(Function(f) mine = depth AndAlso (TypeOf f Is msgboxLORVATRO OrElse f.GetType().Name = "MessageBoxForm"),
                                  Sub(m)
                                      If TypeOf m Is msgboxLORVATRO Then
                                          text = m.Controls("lblMessage").Text
@@ -57,6 +62,7 @@ Module Dialogs
                                      m.Close()
                                  End Sub)
         Click(button)
+        depth -= 1
         tm.Stop()
         Return text
     End Function
