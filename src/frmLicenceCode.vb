@@ -19,13 +19,13 @@ Public Class frmLicenceCode
     End Sub
 
     ''' <summary>
-    ''' Saves to the file given to the constructor; DialogResult becomes OK and the form closes only
-    ''' if that save does not throw.
+    ''' Saves to the file given to the constructor; fileName is set, DialogResult becomes OK and the
+    ''' form closes only if that save does not throw.
     ''' </summary>
     Private Sub btnClose_myClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.myClick
         Try
-            fileName = pfileName
             richResult.Save1(pfileName)
+            fileName = pfileName
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch
@@ -34,16 +34,16 @@ Public Class frmLicenceCode
     End Sub
 
     ''' <summary>
-    ''' Any exception here is ignored; fileName keeps its old value if Save1 fails, and becomes
-    ''' empty if it returns an empty name.
+    ''' Any exception here is ignored; fileName keeps its old value if Save1 fails or returns an
+    ''' empty name.
     ''' </summary>
     Private Sub btnSaveAs_myClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAs.myClick
         Try
             Dim fn As String = richResult.Save1()
             If fn.Length > 0 Then
                 LORVATRO.UI.MessageBox.Show(fn & " was saved.", msgboxLORVATRO.dlg.ERR)
+                fileName = fn
             End If
-            fileName = fn
         Catch
         End Try
 

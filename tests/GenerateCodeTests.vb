@@ -132,10 +132,22 @@ Public Class GenerateCodeTests
 
     <Fact>
     Public Sub CancelledPasteCreatesNoFileAndSaveAsSavesTheText()
-        Dim saved As String = Path.Combine(folder, "saved.xml"), savedMessage As String = Nothing
+        Dim saved As String = Path.Combine(folder, "saved.xml"), savedMessage As String = Nothing, failedMessage As String = Nothing
         Generator(Sub(f)
                       Answer(Of frmLicenceCode)(Sub(d) Click(d.Controls("btnCancel")))
                       Assert.Equal("There were no file created.", MessageOf(f.Controls("btnUseClipBoard")))
+                      ' A Save As given up, then an OK whose save fails (a folder holds the name), create no file either.
+                      Dim blocked As String = Directory.CreateDirectory(Path.Combine(folder, "Registered.xml")).FullName
+                      Answer(Of frmLicenceCode)(Sub(d)
+                                                    Dim tm As Timer = Answer(Function(x) x.GetType().Name = "DialogForm", Sub(x) x.Close())
+                                                    Assert.Null(MessageOf(d.Controls("btnSaveAs")))
+                                                    tm.Stop()
+                                                    failedMessage = MessageOf(d.Controls("btnOK"))
+                                                    Click(d.Controls("btnCancel"))
+                                                End Sub)
+                      Assert.Equal("There were no file created.", MessageOf(f.Controls("btnUseClipBoard")))
+                      Assert.Contains("Registered.xml", failedMessage)
+                      Directory.Delete(blocked)
                       Answer(Of frmLicenceCode)(Sub(d)
                                                     CType(d.Controls("richResult"), EPOrichtextBoxXML2).rtx.Text = "pasted text"
                                                     Dim tm As Timer = AnswerFile(saved)
