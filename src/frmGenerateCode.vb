@@ -63,7 +63,7 @@ Public Class frmGenerateCode
         txtResult.Text = Trim(LaOutput.Text) & "-" & Trim(tbHDDCode.Text)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGenerateCode_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         comModule.SelectedIndex = 0
 

@@ -22,7 +22,7 @@ Public Class frmLicenceCode
     ''' Saves to the file given to the constructor; fileName is set, DialogResult becomes OK and the
     ''' form closes only if that save does not throw.
     ''' </summary>
-    Private Sub btnClose_myClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.myClick
+    Private Sub btnOK_myClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.myClick
         Try
             richResult.Save1(pfileName)
             fileName = pfileName
