@@ -11,7 +11,7 @@ Partial Class frmGridRegistration
         MyBase.Dispose(disposing)
     End Sub
     Friend WithEvents btnClose As LORVATRO.UI.EPObutton
-    Friend WithEvents rtxtSendHttpHeader As LORVATRO.UI.EPOgrid
+    Friend WithEvents gridRegistration As LORVATRO.UI.EPOgrid
 
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
@@ -22,9 +22,9 @@ Partial Class frmGridRegistration
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.btnClose = New LORVATRO.UI.EPObutton()
-        Me.rtxtSendHttpHeader = New LORVATRO.UI.EPOgrid()
+        Me.gridRegistration = New LORVATRO.UI.EPOgrid()
         Me.btnOK = New LORVATRO.UI.EPObutton()
-        CType(Me.rtxtSendHttpHeader, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridRegistration, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'btnClose
@@ -46,22 +46,22 @@ Partial Class frmGridRegistration
         Me.btnClose.UseRectangle = True
         Me.btnClose.useResolution = False
         '
-        'rtxtSendHttpHeader
+        'gridRegistration
         '
-        Me.rtxtSendHttpHeader.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.gridRegistration.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.rtxtSendHttpHeader.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(203, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(234, Byte), Integer))
-        Me.rtxtSendHttpHeader.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.rtxtSendHttpHeader.CaptionVisible = False
-        Me.rtxtSendHttpHeader.DataMember = ""
-        Me.rtxtSendHttpHeader.FlatMode = True
-        Me.rtxtSendHttpHeader.Font = New System.Drawing.Font("Arial", 8.0!)
-        Me.rtxtSendHttpHeader.HeaderForeColor = System.Drawing.SystemColors.ControlText
-        Me.rtxtSendHttpHeader.Location = New System.Drawing.Point(8, 32)
-        Me.rtxtSendHttpHeader.Name = "rtxtSendHttpHeader"
-        Me.rtxtSendHttpHeader.RowHeaderWidth = 0
-        Me.rtxtSendHttpHeader.Size = New System.Drawing.Size(904, 256)
-        Me.rtxtSendHttpHeader.TabIndex = 48
+        Me.gridRegistration.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(203, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(234, Byte), Integer))
+        Me.gridRegistration.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.gridRegistration.CaptionVisible = False
+        Me.gridRegistration.DataMember = ""
+        Me.gridRegistration.FlatMode = True
+        Me.gridRegistration.Font = New System.Drawing.Font("Arial", 8.0!)
+        Me.gridRegistration.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.gridRegistration.Location = New System.Drawing.Point(8, 32)
+        Me.gridRegistration.Name = "gridRegistration"
+        Me.gridRegistration.RowHeaderWidth = 0
+        Me.gridRegistration.Size = New System.Drawing.Size(904, 256)
+        Me.gridRegistration.TabIndex = 48
         '
         'btnOK
         '
@@ -87,15 +87,15 @@ Partial Class frmGridRegistration
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(920, 336)
         Me.Controls.Add(Me.btnOK)
-        Me.Controls.Add(Me.rtxtSendHttpHeader)
+        Me.Controls.Add(Me.gridRegistration)
         Me.Controls.Add(Me.btnClose)
         Me.Name = "frmGridRegistration"
         Me.ShowHelpButton = False
         Me.Text = "Registration grid"
         Me.Controls.SetChildIndex(Me.btnClose, 0)
-        Me.Controls.SetChildIndex(Me.rtxtSendHttpHeader, 0)
+        Me.Controls.SetChildIndex(Me.gridRegistration, 0)
         Me.Controls.SetChildIndex(Me.btnOK, 0)
-        CType(Me.rtxtSendHttpHeader, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridRegistration, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

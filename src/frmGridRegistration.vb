@@ -74,7 +74,7 @@ Public Class frmGridRegistration
 
         Try
 
-            rtxtSendHttpHeader.DataSource = ArrList
+            gridRegistration.DataSource = ArrList
         Catch
             LORVATRO.UI.MessageBox.Show(Err.Description, LORVATRO.UI.msgboxLORVATRO.dlg.ERR)
             Exit Sub
@@ -83,25 +83,25 @@ Public Class frmGridRegistration
 
         ' The lookup below needs a style named "ArrayList"; this check keeps a second one from
         ' being added if the load runs again.
-        If Not rtxtSendHttpHeader.TableStyles.Contains("ArrayList") Then
-            rtxtSendHttpHeader.TableStyles.Add(LORVATRO.UI.EPOgrid.Style())
+        If Not gridRegistration.TableStyles.Contains("ArrayList") Then
+            gridRegistration.TableStyles.Add(LORVATRO.UI.EPOgrid.Style())
         End If
 
         ' Expects that style to have at least two text-box columns, renamed here by index.
-        Dim submitFROM As DataGridTextBoxColumn = CType(rtxtSendHttpHeader.TableStyles("ArrayList").GridColumnStyles(0), DataGridTextBoxColumn)
-        If submitFROM IsNot Nothing Then
-            submitFROM.HeaderText = "Name"
-            submitFROM.Width = 60
-            submitFROM.Alignment = HorizontalAlignment.Center
-            submitFROM.MappingName = "NAME"
+        Dim nameColumn As DataGridTextBoxColumn = CType(gridRegistration.TableStyles("ArrayList").GridColumnStyles(0), DataGridTextBoxColumn)
+        If nameColumn IsNot Nothing Then
+            nameColumn.HeaderText = "Name"
+            nameColumn.Width = 60
+            nameColumn.Alignment = HorizontalAlignment.Center
+            nameColumn.MappingName = "NAME"
         End If
 
-        Dim submitTO As DataGridTextBoxColumn = CType(rtxtSendHttpHeader.TableStyles("ArrayList").GridColumnStyles(1), DataGridTextBoxColumn)
-        If submitTO IsNot Nothing Then
-            submitTO.HeaderText = "Organization"
-            submitTO.Width = 60
-            submitTO.Alignment = HorizontalAlignment.Center
-            submitTO.MappingName = "ORGANIZATION"
+        Dim organizationColumn As DataGridTextBoxColumn = CType(gridRegistration.TableStyles("ArrayList").GridColumnStyles(1), DataGridTextBoxColumn)
+        If organizationColumn IsNot Nothing Then
+            organizationColumn.HeaderText = "Organization"
+            organizationColumn.Width = 60
+            organizationColumn.Alignment = HorizontalAlignment.Center
+            organizationColumn.MappingName = "ORGANIZATION"
         End If
 
 
