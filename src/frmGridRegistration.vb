@@ -46,19 +46,19 @@ Public Class frmGridRegistration
 
                 ' A NULL column comes back as DBNull; any failed conversion jumps to the Catch and
                 ' abandons the whole load.
-                o.Name = (datareader.Item("TXTNAME"))
-                o.Address = (datareader.Item("TXTADDRESS"))
-                o.City = (datareader.Item("TXTCITY"))
-                o.Email = (datareader.Item("TXTEMAIL"))
-                o.LORVATRO1 = (datareader.Item("LORVATRO1"))
-                o.LORVATRO2 = (datareader.Item("LORVATRO2"))
-                o.LORVATRO3 = (datareader.Item("LORVATRO3"))
-                o.Licence = (datareader.Item("LICENCE"))
-                o.Modul = (datareader.Item("MODUL"))
-                o.Organization = (datareader.Item("TXTORGANIZATION"))
-                o.Phone = (datareader.Item("TXTPHONE"))
-                o.Product = (datareader.Item("PRODUCT"))
-                o.Zip = (datareader.Item("TXTZIP"))
+                o.Name = datareader.Item("TXTNAME")
+                o.Address = datareader.Item("TXTADDRESS")
+                o.City = datareader.Item("TXTCITY")
+                o.Email = datareader.Item("TXTEMAIL")
+                o.LORVATRO1 = datareader.Item("LORVATRO1")
+                o.LORVATRO2 = datareader.Item("LORVATRO2")
+                o.LORVATRO3 = datareader.Item("LORVATRO3")
+                o.Licence = datareader.Item("LICENCE")
+                o.Modul = datareader.Item("MODUL")
+                o.Organization = datareader.Item("TXTORGANIZATION")
+                o.Phone = datareader.Item("TXTPHONE")
+                o.Product = datareader.Item("PRODUCT")
+                o.Zip = datareader.Item("TXTZIP")
 
                 ArrList.Add(o)
             End While
