@@ -214,25 +214,25 @@ Public Class frmGenerateCode
                     End If
                     ' Each field is assigned before the next column is checked, so values read
                     ' before a missing column are kept.
-                    pDiskNumber = myCode.makeCode(dr(UCase("LORVATRO1")), myCode.enm.Dekrypt)
+                    pDiskNumber = myCode.makeCode(dr("LORVATRO1"), myCode.enm.Dekrypt)
 
                     If Not .Columns.Contains("LORVATRO3") Then
                         MessageBox.Show("XML file not contain LORVATRO3 column.", msgboxLORVATRO.dlg.Stop)
                         Exit Sub
                     End If
-                    pMacAddress = myCode.makeCode(dr(UCase("LORVATRO3")), myCode.enm.Dekrypt)
+                    pMacAddress = myCode.makeCode(dr("LORVATRO3"), myCode.enm.Dekrypt)
 
                     If Not .Columns.Contains("LORVATRO2") Then
                         MessageBox.Show("XML file not contain LORVATRO2 column.", msgboxLORVATRO.dlg.Stop)
                         Exit Sub
                     End If
-                    pDomain = myCode.makeCode(dr(UCase("LORVATRO2")), myCode.enm.Dekrypt)
+                    pDomain = myCode.makeCode(dr("LORVATRO2"), myCode.enm.Dekrypt)
 
                     If Not .Columns.Contains("LICENCE") Then
                         MessageBox.Show("XML file not contain LICENCE column.", msgboxLORVATRO.dlg.Stop)
                         Exit Sub
                     End If
-                    lblProductName.Text = dr(UCase("LICENCE"))
+                    lblProductName.Text = dr("LICENCE")
 
                 End With
             End If
