@@ -13,15 +13,15 @@ Public Class myCode
         returnval = ""
         If e = enm.Encrypt Then
             For i = 0 To text.Length - 1
-                returnval &= CStr(7 * (Asc(text(i))))
+                returnval &= CStr(7 * Asc(text(i)))
                 returnval &= "x"
             Next
         ElseIf e = enm.Dekrypt Then
             For i = 0 To text.Length - 1
                 If text(i) <> "x" Then
-                    tmp &= CStr(text(i))
+                    tmp &= text(i)
                 Else
-                    returnval &= CStr(Chr(CInt(CInt(tmp) / 7)))
+                    returnval &= Chr(CInt(CInt(tmp) / 7))
                     tmp = ""
                 End If
             Next
